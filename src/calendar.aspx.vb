@@ -802,4 +802,15 @@ Partial Public Class calendar
         End Select
     End Function
 
+    Protected Sub DDButton_Click(ByVal s As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles DDButton.Click
+        ' A day that does not exist in the chosen month (31 in a 30-day month) makes the DateTime
+        ' constructor throw, and the date shown stays as it was.
+        Try
+            ActiveDt = New DateTime(CInt(DDYear.SelectedValue), CInt(DDMonth.SelectedValue), CInt(DDDay.SelectedValue))
+        Catch ex As ArgumentOutOfRangeException
+        End Try
+        SetDatesForMonthYear()
+        Events_Bind(ActiveDt)
+    End Sub
+
 End Class

@@ -1,0 +1,2 @@
+<%@ Control Language="vb" %>
+<div class="footer">Events calendar</div>

@@ -1,0 +1,2 @@
+<%@ Control Language="vb" %>
+<div class="nav"><a href="calendar.aspx">Events calendar</a></div>
