@@ -105,7 +105,6 @@ Class TdsSession
 
     Private Shared Function PreloginResponse() As Byte()
         ' VERSION, ENCRYPTION (2: not supported), INSTOPT, MARS, then the terminator.
-        Dim options As New List(Of Byte())
         Dim values As Byte()() = {New Byte() {15, 0, 0, 0, 0, 0}, New Byte() {2}, New Byte() {0}, New Byte() {0}}
         Dim tokens As Byte() = {0, 1, 2, 4}
         Dim ms As New MemoryStream
