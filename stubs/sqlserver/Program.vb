@@ -29,7 +29,7 @@ End Module
 Class TdsSession
     Private ReadOnly client As TcpClient
     Private ReadOnly stream As NetworkStream
-    Private packetSize As Integer = 4096
+    Private Const PacketSize As Integer = 4096
     Private ReadOnly db As New NpgsqlConnection(TSql.ConnectionString)
     Private Shared ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}
 
@@ -92,7 +92,7 @@ Class TdsSession
         Dim offset = 0
         Dim id = 1
         Do
-            Dim n = Math.Min(packetSize - 8, data.Length - offset)
+            Dim n = Math.Min(PacketSize - 8, data.Length - offset)
             Dim last = offset + n >= data.Length
             Dim size = n + 8
             Dim header As Byte() = {4, CByte(If(last, 1, 0)), CByte(size >> 8), CByte(size And 255), 0, 0, CByte(id And 255), 0}
@@ -124,7 +124,7 @@ Class TdsSession
         Dim ms As New MemoryStream
         Dim w As New BinaryWriter(ms)
         EnvChange(w, 1, Unicode("calendar"), Unicode("master"))
-        EnvChange(w, 4, Unicode(packetSize.ToString()), Unicode(packetSize.ToString()))
+        EnvChange(w, 4, Unicode(PacketSize.ToString()), Unicode(PacketSize.ToString()))
         EnvChange(w, 7, New Byte() {5}.Concat(Collation).ToArray(), {0})
         Dim name = Unicode("sqlserver stand-in")
         w.Write(CByte(&HAD))
@@ -167,7 +167,6 @@ Class TdsSession
         Dim nameLength = r.ReadUInt16()
         If nameLength = &HFFFF Then r.ReadUInt16() Else r.ReadBytes(nameLength * 2)
         r.ReadUInt16()
-        Dim values As New List(Of Object)
         Dim parameters As New List(Of NpgsqlParameter)
         While r.BaseStream.Position < r.BaseStream.Length
             Dim name = Encoding.Unicode.GetString(r.ReadBytes(r.ReadByte() * 2))
@@ -198,11 +197,10 @@ Class TdsSession
                     Return Failure("The stand-in does not take parameters of TDS type " & type)
             End Select
             If p.Value Is Nothing Then p.Value = DBNull.Value
-            values.Add(p.Value)
             parameters.Add(p)
         End While
         ' The first two are the statement and the declarations of the others.
-        Return Execute(CStr(values(0)), parameters.Skip(2).ToList(), True)
+        Return Execute(CStr(parameters(0).Value), parameters.Skip(2).ToList(), True)
     End Function
 
     Private Shared Function ReadShortText(r As BinaryReader) As Object

@@ -104,6 +104,9 @@ CREATE OPERATOR + (LEFTARG = text, RIGHTARG = text, FUNCTION = tsql_concat);"
         Return results
     End Function
 
+    ' The word that starts at a given place.
+    Private Shared ReadOnly WordAt As New Regex("\G\w*")
+
     ''' <summary>
     ''' Splits a batch into statements: at semicolons, and before DECLARE, INSERT, CREATE, UPDATE, DELETE,
     ''' DROP and SELECT outside brackets and quotes, except the SELECT that an INSERT takes its rows from.
@@ -127,7 +130,7 @@ CREATE OPERATOR + (LEFTARG = text, RIGHTARG = text, FUNCTION = tsql_concat);"
             ElseIf ch = ")"c Then
                 depth -= 1
             ElseIf depth = 0 AndAlso (ch = ";"c OrElse Char.IsLetter(ch) AndAlso (i = 0 OrElse Not Regex.IsMatch(sql(i - 1), "[\w@.#]"))) Then
-                Dim word = Regex.Match(sql.Substring(i), "^\w*").Value.ToUpperInvariant()
+                Dim word = WordAt.Match(sql, i).Value.ToUpperInvariant()
                 Dim cut = ch = ";"c OrElse word = "SELECT" AndAlso Not inserting OrElse
                           {"DECLARE", "INSERT", "CREATE", "UPDATE", "DELETE", "DROP"}.Contains(word)
                 If word = "INSERT" OrElse word = "SELECT" OrElse word = "VALUES" Then inserting = word = "INSERT"
