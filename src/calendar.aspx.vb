@@ -206,7 +206,7 @@ Partial Public Class calendar
             & "INSERT INTO @tbl2 SELECT event_id ,MIN(minDate) FROM @tbl T GROUP BY event_id " _
             & "SELECT DISTINCT DATENAME(MM,d.start_date) + ', ' + CAST(DATEPART(yyyy,d.start_date) as CHAR(4)) as StartMonth, " _
             & "DATEADD(dd,-DATEPART(dd,d.start_date)+1,d.start_date) as mnth " _
-            & "FROM event_daterange d JOIN @tbl2 T on DATEDIFF(dd,@ActiveDt,d.start_date)= T.minDate " _
+            & "FROM event_daterange d JOIN @tbl2 T on d.event_id=T.event_id AND DATEDIFF(dd,@ActiveDt,d.start_date)= T.minDate " _
             & "JOIN event_master e on d.event_id=e.event_id " _
             & "WHERE e.is_everyday='False' AND e.iscoming_soon='True' AND e.status='True' " _
             & "AND e.del_status='True' ORDER BY mnth "
@@ -227,7 +227,7 @@ Partial Public Class calendar
             & "Else " _
             & "DATENAME(MM,d.start_date) + ' ' + CAST(DATEPART(dd,d.start_date) as CHAR(2)) + ', ' + CAST(DATEPART(yyyy,d.start_date) as CHAR(4))  " _
             & "END as event_dt,d.start_date " _
-            & "FROM event_daterange d JOIN @tbl2 T on DATEDIFF(dd,@ActiveDt,d.start_date)= T.minDate " _
+            & "FROM event_daterange d JOIN @tbl2 T on d.event_id=T.event_id AND DATEDIFF(dd,@ActiveDt,d.start_date)= T.minDate " _
             & "JOIN event_master e on d.event_id=e.event_id " _
             & "WHERE e.is_everyday='False' AND e.iscoming_soon='True' AND e.status='True' " _
             & "AND e.del_status='True' Order by d.start_date "

@@ -1,3 +1,5 @@
+Imports System.Text.RegularExpressions
+
 ''' <summary>calendar.aspx, jobs 1 to 6, with the host's clock on Tuesday 2018-03-06 and tests/data.sql.</summary>
 Public Class CalendarPageTests
 
@@ -14,6 +16,8 @@ Public Class CalendarPageTests
         Assert.DoesNotContain("Old Show", b.Html)
         Assert.Matches("(?s)Every day.*Daily Film.*The museum film", b.Html)
         Assert.Matches("(?s)March, 2018.*Harbor Walk.*March 20, 2018.*April, 2018.*Easter Fair.*April 1 , 2018", b.Html)
+        ' Harbor Walk's later range starts with Easter Fair's first; only its earliest is listed.
+        Assert.Equal(1, Regex.Matches(b.Html, "Harbor Walk").Count)
     End Sub
 
     <Fact>

@@ -20,6 +20,7 @@ INSERT INTO event_daterange VALUES (1, '2018-03-05', '2018-03-20')
 INSERT INTO event_daterange VALUES (2, '2018-03-06', '2018-03-27')
 INSERT INTO event_daterange VALUES (4, '2018-04-01', '2018-04-02')
 INSERT INTO event_daterange VALUES (5, '2018-03-20', '2018-03-20')
+INSERT INTO event_daterange VALUES (5, '2018-04-01', '2018-04-01')
 INSERT INTO event_daterange VALUES (6, '2018-03-21', '2018-03-21')
 GO
 INSERT INTO event_contacts VALUES (1, 'Ann Lee', 'ann@example.org', '555-0100')
