@@ -107,19 +107,19 @@ Partial Public Class calendar
         Dim da As SqlClient.SqlDataAdapter
         ' DT_COL is always one of seven fixed column names, chosen by day number 1 (Sunday) to 7
         ' (Saturday).
-        If (DayOfEvroDorWeek(ActiveDate) = 1) Then
+        If (DayNoOfWeek(ActiveDate) = 1) Then
             DT_COL = "on_sundays"
-        ElseIf (DayOfEvroDorWeek(ActiveDate) = 2) Then
+        ElseIf (DayNoOfWeek(ActiveDate) = 2) Then
             DT_COL = "on_mondays"
-        ElseIf (DayOfEvroDorWeek(ActiveDate) = 3) Then
+        ElseIf (DayNoOfWeek(ActiveDate) = 3) Then
             DT_COL = "on_tuesdays"
-        ElseIf (DayOfEvroDorWeek(ActiveDate) = 4) Then
+        ElseIf (DayNoOfWeek(ActiveDate) = 4) Then
             DT_COL = "on_wednesdays"
-        ElseIf (DayOfEvroDorWeek(ActiveDate) = 5) Then
+        ElseIf (DayNoOfWeek(ActiveDate) = 5) Then
             DT_COL = "on_thursdays"
-        ElseIf (DayOfEvroDorWeek(ActiveDate) = 6) Then
+        ElseIf (DayNoOfWeek(ActiveDate) = 6) Then
             DT_COL = "on_fridays"
-        ElseIf (DayOfEvroDorWeek(ActiveDate) = 7) Then
+        ElseIf (DayNoOfWeek(ActiveDate) = 7) Then
             DT_COL = "on_saturdays"
         End If
         ' New code with DateRange Start
@@ -767,7 +767,7 @@ Partial Public Class calendar
                 End If
             Next
             For Each dr As System.Data.DataRow In dsWeekDayHolidays.Tables(0).Rows
-                If dr("Holiday_Day_No") = DayOfEvroDorWeek(ActiveDt) Then
+                If dr("Holiday_Day_No") = DayNoOfWeek(ActiveDt) Then
                     If Not IsDBNull(dr("Message")) Then
                         lblHolidayMsg.Text = dr("Message")
                     Else
@@ -783,7 +783,7 @@ Partial Public Class calendar
     ''' <summary>
     ''' 1 = Sunday to 7 = Saturday, the same numbering as the grid columns and Holiday_Day_No.
     ''' </summary>
-    Private Function DayOfEvroDorWeek(ByVal dt As Date) As Integer
+    Private Function DayNoOfWeek(ByVal dt As Date) As Integer
         Select Case dt.DayOfWeek
             Case DayOfWeek.Sunday
                 Return 1

@@ -583,7 +583,7 @@ Partial Class detail
     ''' <summary>
     ''' Uses the same Sunday=1 through Saturday=7 column numbering as GetWeekandDayFromDate.
     ''' </summary>
-    Private Function DayOfEvroDorWeek(ByVal dt As DateTime) As Integer
+    Private Function DayNoOfWeek(ByVal dt As DateTime) As Integer
         Select Case dt.DayOfWeek
             Case 0 : Return 1
             Case 1 : Return 2
