@@ -324,11 +324,9 @@ Partial Public Class calendar
         Dim CurrMnth As Integer()
         CurrMnth = GetWeekandDayFromDate(ActiveDt)
 
+        'Get the Array position of the Calendar Start Date
         Dim CurrStDate As Integer()
         CurrStDate = GetWeekandDayFromDate(mStart)
-        'Get the Array position of the Calendar Start Date
-        Dim CurrDate As Integer()
-        CurrDate = GetWeekandDayFromDate(Now().Date)
         ' Sunday is 0, so the 1st goes in column dow + 1.
         Dim dow = mStart.DayOfWeek
         Select Case (dow) ' The linkbutton id in calendarTable(Table) to be assigned for the Start Date of month
