@@ -26,7 +26,7 @@ Partial Class detail
             GetSingleDayClosingForThisMonth()
             SetDatesForMonthYear()
 
-            lnkBackToCalendar.Text = "< Back to " + FormatDateTime(ActiveDt, 1)
+            lnkBackToCalendar.Text = "< Back to " + FormatDateTime(ActiveDt, DateFormat.LongDate)
 
             Dim EventID As Integer = Request.QueryString("EventId")
             Bind_Events_Detail_View(EventID)
@@ -198,7 +198,7 @@ Partial Class detail
 
         Dim arrFD() As Integer
         arrFD = GetWeekandDayFromDate(FirstDay)
-        Select Case CType(FirstDay.DayOfWeek, Integer)
+        Select Case FirstDay.DayOfWeek
             Case 0
                 s11.Text = 1
                 FirstDayOfCalendar = 1
@@ -585,13 +585,13 @@ Partial Class detail
     ''' </summary>
     Private Function DayNoOfWeek(ByVal dt As DateTime) As Integer
         Select Case dt.DayOfWeek
-            Case 0 : Return 1
-            Case 1 : Return 2
-            Case 2 : Return 3
-            Case 3 : Return 4
-            Case 4 : Return 5
-            Case 5 : Return 6
-            Case 6 : Return 7
+            Case DayOfWeek.Sunday : Return 1
+            Case DayOfWeek.Monday : Return 2
+            Case DayOfWeek.Tuesday : Return 3
+            Case DayOfWeek.Wednesday : Return 4
+            Case DayOfWeek.Thursday : Return 5
+            Case DayOfWeek.Friday : Return 6
+            Case DayOfWeek.Saturday : Return 7
         End Select
     End Function
     Private Sub DDButton_Click(ByVal sender As Object, ByVal e As ImageClickEventArgs) Handles DDButton.Click
